@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class VoucherUpdateForm
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSav.Click
+    Private Sub cmdsav_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveButton.Click
         ' Totals are recalculated first so that DiffAmnt matches the grid as it is now.
         RefrTotal()
 
@@ -21,7 +21,8 @@ Partial Public Class VoucherUpdateForm
             misErrors = misErrors + 1
         End If
 
-        If (misErrors <= 0) And (DataGridView1.Rows.Count <= 0) Then
+        ' The grid's row for a new entry, shown while adding or editing, is not a line.
+        If (misErrors <= 0) And (DataGridView1.Rows.Count - IIf(DataGridView1.AllowUserToAddRows, 1, 0) <= 0) Then
             MsgBox("No Child Transactions exist, save will not process further", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
@@ -101,6 +102,7 @@ Partial Public Class VoucherUpdateForm
             mQuery &= "cheqdate='',"
             mQuery &= "cheqdrwn='',"
             mQuery &= "iscancel=0,cancuser='',cancdttm='',"
+            mQuery &= "docname='" & SqlText(Trim(docname.Text)) & "',"
             mQuery = mQuery & "updtuser='" & sUserId & "',"
             mQuery = mQuery & "updtdttm='" & Format(Now, "yyyyMMdd hh:mm") & "' "
             mQuery = mQuery & "where vochtype='" & SqlText(vochtype.Text) & "' and vochno='" & SqlText(vochno.Text) & "' "
@@ -383,13 +385,5 @@ chk1:
         ' Totals are refreshed so that the difference reflects the removed line.
         RefrTotal()
     End Sub
-
-    ''' <summary>
-    ''' Backslashes are doubled because MySQL string literals treat them as escapes by default.
-    ''' Quotes are doubled so "it's" becomes "it''s".
-    ''' </summary>
-    Private Function SqlText(ByVal sValue As String) As String
-        Return Replace(Replace(sValue, "\", "\\"), "'", "''")
-    End Function
 
 End Class

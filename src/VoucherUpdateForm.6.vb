@@ -43,7 +43,7 @@ Partial Public Class VoucherUpdateForm
         ShowRemarks.Visible = False
         ' Writes the edited remark back into the row being edited. This assumes the grid has a
         ' current row.
-        DataGridView1.CurrentRow.Cells("REMARKS").Value = Trim(remarks.Text)
+        DataGridView1.CurrentRow.Cells("remarks").Value = Trim(remarks.Text)
         DataGridView1.Focus()
     End Sub
 
@@ -91,11 +91,11 @@ Partial Public Class VoucherUpdateForm
         dtFindHelpData = New DataTable("FindHelpData")
         dtFindHelpData = getdata(dsnCompType, dsnCompStr, mFindQuery)
         Me.FindGrid.DataSource = dtFindHelpData.DefaultView
-        ' These column names must match the query's field names and its aliases Debit and Credit.
-        ' The lookup by name ignores case, so "vochdate" finds VochDate.
+        ' These column names must match the query's field names and its aliases Debit and Credit,
+        ' written as the query writes them: under Mono the lookup by name is case-sensitive.
         With Me.FindGrid
-            .Columns("vochdate").Width = 75
-            .Columns("vochdate").HeaderText = "Date"
+            .Columns("VochDate").Width = 75
+            .Columns("VochDate").HeaderText = "Date"
             .Columns("VochType").Width = 50
             .Columns("VochType").HeaderText = "Type"
             .Columns("VochNo").Width = 75
@@ -122,7 +122,7 @@ Partial Public Class VoucherUpdateForm
             .Columns("Credit").Width = 100
             .Columns("Credit").HeaderText = "Credit"
         End With
-        With FindGrid.Columns("debit")
+        With FindGrid.Columns("Debit")
             .ValueType = GetType(Double)
             .DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
             ' N2 shows two decimals with thousands separators, formatted by _culture.
@@ -149,7 +149,7 @@ Partial Public Class VoucherUpdateForm
             If e.RowIndex >= 0 Then
                 lSearch = ""
                 With FindGrid
-                    lSearch = .Rows(e.RowIndex).Cells("vochno").Value
+                    lSearch = .Rows(e.RowIndex).Cells("VochNo").Value
                 End With
                 ' A non-zero length is treated as True, so only a non-blank voucher number loads
                 ' the record.
@@ -198,7 +198,7 @@ Partial Public Class VoucherUpdateForm
     Private Sub cmdPrnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         RefrPrnt(2)
     End Sub
-    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrvw.Click
+    Private Sub cmdPrvw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreviewButton.Click
         RefrPrnt(1)
     End Sub
     Private Sub RefrPrnt(ByVal destout As Integer)
@@ -251,10 +251,11 @@ Partial Public Class VoucherUpdateForm
             If Not My.Computer.FileSystem.DirectoryExists(sStartupPath & "\documents") Then
                 My.Computer.FileSystem.CreateDirectory(sStartupPath & "\documents")
             End If
-            ' Scans back to the last backslash to keep only the file name. For example,
-            ' "C:\a\b\report.pdf" gives "report.pdf", and a name with no backslash is kept whole.
+            ' Scans back to the last directory separator to keep only the file name. For example,
+            ' "C:\a\b\report.pdf" on Windows or "/a/b/report.pdf" on Mono gives "report.pdf", and a
+            ' name with no separator is kept whole.
             For li = Len(lFName) To 1 Step -1
-                If Mid(lFName, li, 1) = "\" Then Exit For
+                If Mid(lFName, li, 1) = Path.DirectorySeparatorChar Then Exit For
                 lpDocName = Mid(lFName, li, 1) & lpDocName
             Next
             docname.Text = lpDocName
