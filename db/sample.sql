@@ -8,4 +8,4 @@ insert into glaccts (brancode, acctcode, acctdesc, ctrldetl) values
   (1, '4000', 'Sales', 2),
   (2, '1000', 'Petty Cash', 2),
   (2, '4000', 'Branch Sales', 2);
-insert into glprojects (brancode, projcode, projdesc) values (0, 1, 'General');
+insert into glprojects (brancode, projcode, projdesc) values (1, 1, 'General');

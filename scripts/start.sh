@@ -9,5 +9,8 @@ export MONO_IOMAP=all
 if [ -n "${DISPLAY:-}" ]; then
   mono example/bin/Debug/net48/VoucherHost.exe
 else
+  # View Document opens the document's address with xdg-open, which, with no desktop, runs
+  # x-www-browser: Debian's dillo is one.
+  dpkg -s dillo >/dev/null 2>&1 || { apt-get update -q; DEBIAN_FRONTEND=noninteractive apt-get install -y -q dillo; }
   xvfb-run -a -s "-screen 0 1280x800x24" sh -c 'openbox >/dev/null 2>&1 & mono example/bin/Debug/net48/VoucherHost.exe'
 fi

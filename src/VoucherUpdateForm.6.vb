@@ -274,8 +274,13 @@ Partial Public Class VoucherUpdateForm
             lpDocname = Trim(vochtype.Text) & "_" & Trim(vochno.Text) & "_" & Trim(docname.Text)
             docFullName = MWeb_URL_Docs & lpDocname
             ' Process.Start passes the combined path to the shell, which opens it with the default
-            ' handler for that kind of address.
-            System.Diagnostics.Process.Start(docFullName)
+            ' handler for that kind of address. Mono's shell execute no longer reaches xdg-open, so
+            ' on Unix xdg-open is started by name with the address.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", docFullName)
+            Else
+                System.Diagnostics.Process.Start(docFullName)
+            End If
         End If
     End Sub
 

@@ -18,7 +18,7 @@ Public Class DocumentTests
     End Function
 
     <Fact>
-    Public Sub APickedDocumentIsUploadedOnSaveKeptAndServedOverTheWeb()
+    Public Sub APickedDocumentIsUploadedOnSaveKeptAndViewedOverTheWeb()
         Session()
         Voucher("26010001", #1/5/2026#, "1000,100,0", "4000,0,100")
         Dim picked = NewFile("receipt.txt")
@@ -30,10 +30,23 @@ Public Class DocumentTests
         f.SaveButton.PerformClick()
         Assert.StartsWith("Backup File [", Said.Single())
         Assert.Equal("receipt.txt", Scalar("select docname from glmast"))
-        Assert.Equal(IO.File.ReadAllText(picked), New WebClient().DownloadString(MWeb_URL_Docs & "JV_26010001_receipt.txt"))
         f.Close()
         f = Open()
         Assert.Equal("receipt.txt", f.docname.Text)
+        ' With no desktop, xdg-open runs $BROWSER: here a script that writes down the address.
+        Dim opened = Path.Combine(Path.GetTempPath(), "glv-opened.txt")
+        Dim browser = Path.Combine(Path.GetTempPath(), "glv-browser.sh")
+        IO.File.Delete(opened)
+        IO.File.WriteAllText(browser, "#!/bin/sh" & vbLf & "echo ""$1"" > " & opened & vbLf)
+        Environment.SetEnvironmentVariable("BROWSER", "sh " & browser)
+        f.cmdView.PerformClick()
+        For i = 1 To 100
+            If IO.File.Exists(opened) AndAlso New FileInfo(opened).Length > 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Dim url = MWeb_URL_Docs & "JV_26010001_receipt.txt"
+        Assert.Equal(url, IO.File.ReadAllText(opened).Trim())
+        Assert.Equal(IO.File.ReadAllText(picked), New WebClient().DownloadString(url))
         f.Close()
     End Sub
 

@@ -45,7 +45,7 @@ Module Driver
              "insert into glaccts (brancode,acctcode,acctdesc,ctrldetl,inactive,iscancel) values " &
              "(1,'1000','Cash in Hand',2,0,0),(1,'2000','Trade Debtors',1,0,0),(1,'4000','Sales',2,0,0)," &
              "(1,'1200','Old Bank',2,1,0),(1,'1300','Closed Bank',2,0,1),(2,'1000','Petty Cash',2,0,0);" &
-             "insert into glprojects (projcode,projdesc) values (1,'General')")
+             "insert into glprojects (brancode,projcode,projdesc) values (1,1,'General')")
         Said.Clear() : Replies.Clear() : Seen.Clear() : OnWindow = Nothing
         Watch.Start()
     End Sub

@@ -5,11 +5,13 @@ Public Class VoucherTests
         Session()
         Voucher("26010001", #1/5/2026#, "1000,100,0", "4000,0,100")
         Voucher("26010002", #1/6/2026#, "1000,250.5,0", "4000,0,200", "4000,0,50.5")
+        Exec("update gltran set projcode=1 where vochno='26010002' and tranno=2")
         Dim f = Open()
         Assert.Equal("Journal @ Test Co (TESTER) Ver. 1.0.0.0", f.Text)
         Assert.Equal("26010002", f.vochno.Text)
         Assert.Equal(3, f.DataGridView1.Rows.Count)
         Assert.Equal("Cash in Hand", f.DataGridView1.Rows(0).Cells("acctdesc").Value)
+        Assert.Equal("General", f.DataGridView1.Rows(1).Cells("projdesc").Value)
         Assert.Equal("250.50", f.Tdramount.Text)
         Assert.Equal("250.50", f.Tcramount.Text)
         Assert.Equal("0.00", f.DiffAmnt.Text)
@@ -284,6 +286,12 @@ Public Class VoucherTests
                    End Sub
         f.PreviewButton.PerformClick()
         Assert.IsType(Of ShowHTMLRpt)(shown)
+        ' Mono's WebBrowser hands back no DocumentText, so the report the click built is read again.
+        Dim report As String = Raise(f, "ConvertToHtmlFile")
+        Assert.Contains("Test Co", report)
+        Assert.Contains("JV - 26010001", report)
+        Assert.Contains("Cash in Hand", report)
+        Assert.Matches("Total : .*100\.00", report)
         f.Close()
     End Sub
 
