@@ -275,9 +275,10 @@ Partial Public Class VoucherUpdateForm
             docFullName = MWeb_URL_Docs & lpDocname
             ' Process.Start passes the combined path to the shell, which opens it with the default
             ' handler for that kind of address. Mono's shell execute no longer reaches xdg-open, so
-            ' on Unix xdg-open is started by name with the address.
+            ' on Unix xdg-open is started by name with the escaped address, one argument even when
+            ' the name has a space.
             If Environment.OSVersion.Platform = PlatformID.Unix Then
-                System.Diagnostics.Process.Start("xdg-open", docFullName)
+                System.Diagnostics.Process.Start("xdg-open", New Uri(docFullName).AbsoluteUri)
             Else
                 System.Diagnostics.Process.Start(docFullName)
             End If

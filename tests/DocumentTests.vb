@@ -21,18 +21,18 @@ Public Class DocumentTests
     Public Sub APickedDocumentIsUploadedOnSaveKeptAndViewedOverTheWeb()
         Session()
         Voucher("26010001", #1/5/2026#, "1000,100,0", "4000,0,100")
-        Dim picked = NewFile("receipt.txt")
+        Dim picked = NewFile("receipt 1.txt")
         Dim f = Open()
         f.cmdEdt.PerformClick()
         Choose(picked)
         f.PickFile.PerformClick()
-        Assert.Equal("receipt.txt", f.docname.Text)
+        Assert.Equal("receipt 1.txt", f.docname.Text)
         f.SaveButton.PerformClick()
         Assert.StartsWith("Backup File [", Said.Single())
-        Assert.Equal("receipt.txt", Scalar("select docname from glmast"))
+        Assert.Equal("receipt 1.txt", Scalar("select docname from glmast"))
         f.Close()
         f = Open()
-        Assert.Equal("receipt.txt", f.docname.Text)
+        Assert.Equal("receipt 1.txt", f.docname.Text)
         ' With no desktop, xdg-open runs $BROWSER: here a script that writes down the address.
         Dim opened = Path.Combine(Path.GetTempPath(), "glv-opened.txt")
         Dim browser = Path.Combine(Path.GetTempPath(), "glv-browser.sh")
@@ -44,7 +44,7 @@ Public Class DocumentTests
             If IO.File.Exists(opened) AndAlso New FileInfo(opened).Length > 0 Then Exit For
             Threading.Thread.Sleep(100)
         Next
-        Dim url = MWeb_URL_Docs & "JV_26010001_receipt.txt"
+        Dim url = MWeb_URL_Docs & "JV_26010001_receipt%201.txt"
         Assert.Equal(url, IO.File.ReadAllText(opened).Trim())
         Assert.Equal(IO.File.ReadAllText(picked), New WebClient().DownloadString(url))
         f.Close()
