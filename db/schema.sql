@@ -1,6 +1,6 @@
 -- The company database tables that the voucher form reads and writes.
 -- Dates stamped by the form (entrdttm, updtdttm, cancdttm) and cheqdate, refdate and postdate
--- are text: the form writes '' and 'yyyyMMdd hh:mm' into them.
+-- are text: the form writes '' and 'yyyyMMdd HH:mm' into them.
 
 create table adbranches (
   brancode int not null primary key,

@@ -27,13 +27,17 @@ Public Module DBFunctions
         Return dt.Rows(0)(0).ToString
     End Function
 
-    ''' <summary>Runs the SQL, which may be several statements joined by ';'. Returns "" or the error's message.</summary>
+    ''' <summary>
+    ''' Runs the SQL, which may be several statements joined by ';', in one transaction: when one
+    ''' fails, none of them stays. Returns "" or the error's message.
+    ''' </summary>
     Public Function exec_sql(ByVal sType As String, ByVal sConnStr As String, ByVal sQuery As String) As String
         Try
             Using cn As New MySqlConnection(sConnStr)
                 cn.Open()
-                Using cmd As New MySqlCommand(sQuery, cn)
+                Using tr As MySqlTransaction = cn.BeginTransaction(), cmd As New MySqlCommand(sQuery, cn, tr)
                     cmd.ExecuteNonQuery()
+                    tr.Commit()
                 End Using
             End Using
             Return ""

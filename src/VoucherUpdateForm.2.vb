@@ -394,15 +394,11 @@ Partial Public Class VoucherUpdateForm
                 mQuery &= "iscancel=1,"
                 mQuery &= "cancuser='" & SqlText(sUserId) & "',"
                 mQuery &= "cancdttm='" & Format(Now, "yyyy-MM-dd HH:mm") & "' "
-                mQuery &= "Where vochtype='" & SqlText(Me.vochtype.Text) & "' and vochno='" & SqlText(Me.vochno.Text) & "' "
+                mQuery &= "Where vochtype='" & SqlText(Me.vochtype.Text) & "' and vochno='" & SqlText(Me.vochno.Text) & "'; "
+                ' The gltran lines are flagged in the same call, which exec_sql runs as one
+                ' transaction, so the header is never left cancelled over active lines.
+                mQuery &= "update gltran set iscancel=1 Where vochtype='" & SqlText(Me.vochtype.Text) & "' and vochno='" & SqlText(Me.vochno.Text) & "' "
                 mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
-
-                ' The gltran lines are flagged only if the header update returned no error text.
-                ' The two updates run as separate statements.
-                If Len(Trim(mErrMessage)) <= 0 Then
-                    mQuery = "update gltran set iscancel=1 Where vochtype='" & SqlText(Me.vochtype.Text) & "' and vochno='" & SqlText(Me.vochno.Text) & "' "
-                    mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
-                End If
 
                 If Len(Trim(mErrMessage)) > 0 Then
                     misErrors += 1

@@ -47,7 +47,9 @@ Partial Public Class VoucherUpdateForm
 
         ' A new voucher number is the yyMM prefix of the voucher date followed by a 4-digit
         ' sequence within that type and month, so the first of a month is prefix & "0001".
-        If (Val(vochno.Text) <= 0) Then
+        ' A voucher not yet saved (CurRec 0) takes a fresh number at every save, so one that
+        ' another user took meanwhile is not reused.
+        If (Val(vochno.Text) <= 0) Or CurRec <= 0 Then
             Dim varTemp As String = ""
             mQuery = "select max(vochno) as MaxVochno "
             mQuery = mQuery & "from glmast "
@@ -72,16 +74,17 @@ Partial Public Class VoucherUpdateForm
         mQuery = "vochtype='" & SqlText(Trim(vochtype.Text)) & "' "
         mQuery = mQuery & "and vochno='" & SqlText(Trim(vochno.Text)) & "' "
         Dim chk As Boolean = check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery)
-        ' If a header already exists for this type and number, no insert is made and the update
-        ' below overwrites its fields.
-        If chk = True Then
+        ' If a header already exists for a voucher being edited (CurRec above 0), no insert is
+        ' made and the update below overwrites its fields. A new voucher always inserts, so a
+        ' number that another user saved first fails on the key instead of being overwritten.
+        If chk = True And CurRec > 0 Then
 
         Else
             mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
             mQuery &= "iscancel,cancuser,cancdttm,entruser,entrdttm) "
             mQuery = mQuery & "Values(0,'" & SqlText(vochtype.Text) & "',"
             mQuery = mQuery & "'" & SqlText(Trim(vochno.Text)) & "',"
-            mQuery = mQuery + "0,'','','" & sUserId & "','" & Format(Now, "yyyyMMdd hh:mm") & "'"
+            mQuery = mQuery + "0,'','','" & sUserId & "','" & Format(Now, "yyyyMMdd HH:mm") & "'"
             mQuery = mQuery + ")"
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) <= 0 Then
@@ -104,7 +107,7 @@ Partial Public Class VoucherUpdateForm
             mQuery &= "iscancel=0,cancuser='',cancdttm='',"
             mQuery &= "docname='" & SqlText(Trim(docname.Text)) & "',"
             mQuery = mQuery & "updtuser='" & sUserId & "',"
-            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyyMMdd hh:mm") & "' "
+            mQuery = mQuery & "updtdttm='" & Format(Now, "yyyyMMdd HH:mm") & "' "
             mQuery = mQuery & "where vochtype='" & SqlText(vochtype.Text) & "' and vochno='" & SqlText(vochno.Text) & "' "
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) > 0 Then
@@ -135,7 +138,9 @@ Partial Public Class VoucherUpdateForm
 
         'while we cross and verify the data in the grid, prepare your query too 
         For i = 0 To DataGridView1.Rows.Count - 1
-            If IsDBNull(DataGridView1.Rows(i).Cells("acctcode").Value) Then
+            ' A line with no account is skipped: a cell never typed into holds Nothing, one that
+            ' was cleared holds DBNull.
+            If IsDBNull(DataGridView1.Rows(i).Cells("acctcode").Value) Or IsNothing(DataGridView1.Rows(i).Cells("acctcode").Value) Then
                 Continue For
             Else
                 mDrAmount = 0

@@ -392,7 +392,8 @@ Partial Public Class VoucherUpdateForm
         html.Append("</tr>")
         ' The grid must contain tranno, brancode, brandesc, acctcode, acctdesc, refno, remarks,
         ' dramount and cramount columns. DBNull cells print as a non-breaking space so the cell
-        ' borders still draw.
+        ' borders still draw. Text cells are HTML-encoded, so markup typed into a line prints as
+        ' text.
         For i = 0 To DataGridView1.Rows.Count - 1
             html.Append("<tr align='left' valign='top'>")
             html.Append("<td align='right' valign='top' style='border: solid 1px blue;'>")
@@ -406,42 +407,42 @@ Partial Public Class VoucherUpdateForm
             If IsDBNull(DataGridView1.Rows(i).Cells("brancode").Value) Then
                 html.Append("&nbsp;")
             Else
-                html.Append(DataGridView1.Rows(i).Cells("brancode").Value)
+                html.Append(System.Net.WebUtility.HtmlEncode(DataGridView1.Rows(i).Cells("brancode").Value))
             End If
             html.Append("</td>")
             html.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(i).Cells("brandesc").Value) Then
                 html.Append("&nbsp;")
             Else
-                html.Append(DataGridView1.Rows(i).Cells("brandesc").Value)
+                html.Append(System.Net.WebUtility.HtmlEncode(DataGridView1.Rows(i).Cells("brandesc").Value))
             End If
             html.Append("</td>")
             html.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(i).Cells("acctcode").Value) Then
                 html.Append("&nbsp;")
             Else
-                html.Append(DataGridView1.Rows(i).Cells("acctcode").Value)
+                html.Append(System.Net.WebUtility.HtmlEncode(DataGridView1.Rows(i).Cells("acctcode").Value))
             End If
             html.Append("</td>")
             html.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(i).Cells("acctdesc").Value) Then
                 html.Append("&nbsp;")
             Else
-                html.Append(DataGridView1.Rows(i).Cells("acctdesc").Value)
+                html.Append(System.Net.WebUtility.HtmlEncode(DataGridView1.Rows(i).Cells("acctdesc").Value))
             End If
             html.Append("</td>")
             html.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(i).Cells("refno").Value) Then
                 html.Append("&nbsp;")
             Else
-                html.Append(DataGridView1.Rows(i).Cells("refno").Value)
+                html.Append(System.Net.WebUtility.HtmlEncode(DataGridView1.Rows(i).Cells("refno").Value))
             End If
             html.Append("</td>")
             html.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
             If IsDBNull(DataGridView1.Rows(i).Cells("remarks").Value) Then
                 html.Append("&nbsp;")
             Else
-                html.Append(DataGridView1.Rows(i).Cells("remarks").Value)
+                html.Append(System.Net.WebUtility.HtmlEncode(DataGridView1.Rows(i).Cells("remarks").Value))
             End If
             html.Append("</td>")
             html.Append("<td align='right' valign='top' style='border: solid 1px blue;'>")

@@ -39,7 +39,7 @@ Module Driver
         Directory.CreateDirectory(sStartupPath)
         MFTP_HostName_Docs = "ftp://127.0.0.1:12121" : MFTP_UserName_Docs = "gl" : MFTP_Password_Docs = "gl-pass"
         MWeb_URL_Docs = "http://127.0.0.1:18021/"
-        Exec("delete from glmast; delete from gltran; delete from glaccts; delete from adbranches; delete from glprojects; delete from adposting")
+        Exec("drop trigger if exists refused; delete from glmast; delete from gltran; delete from glaccts; delete from adbranches; delete from glprojects; delete from adposting")
         Exec("insert into adbranches (brancode,brandesc) values (1,'Head Office'),(2,'City Branch'),(3,'Closed Branch');" &
              "update adbranches set iscancel=1 where brancode=3;" &
              "insert into glaccts (brancode,acctcode,acctdesc,ctrldetl,inactive,iscancel) values " &

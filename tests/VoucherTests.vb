@@ -151,6 +151,10 @@ Public Class VoucherTests
         f.NewButton.PerformClick()
         AddLine(f, "1000", "75", "0")
         AddLine(f, "4000", "0", "75")
+        ' A line with amounts but no account is not saved.
+        f.BAdd.PerformClick()
+        Type(f, 2, "dramount", "30")
+        Type(f, 2, "cramount", "30")
         f.SaveButton.PerformClick()
         Assert.Empty(Said)
         Assert.Equal(Today & "0001", f.vochno.Text)
@@ -171,8 +175,14 @@ Public Class VoucherTests
         f.NewButton.PerformClick()
         AddLine(f, "1000", "10", "0")
         AddLine(f, "4000", "0", "10")
+        ' The number of a save that failed, taken by another user meanwhile, is not reused.
+        Exec("create trigger refused before insert on glmast for each row signal sqlstate '45000' set message_text='header is locked'")
         f.SaveButton.PerformClick()
-        Assert.Equal(Today & "0042", f.vochno.Text)
+        Exec("drop trigger refused")
+        Voucher(Today & "0042", Now, "1000,7,0", "4000,0,7")
+        f.SaveButton.PerformClick()
+        Assert.Equal(Today & "0043", f.vochno.Text)
+        Assert.Equal("7.00", Scalar("select sum(dramount) from gltran where vochno='" & Today & "0042'"))
         f.Close()
     End Sub
 
@@ -200,6 +210,11 @@ Public Class VoucherTests
         f.cmdEdt.PerformClick()
         Type(f, 0, "dramount", "60")
         Type(f, 1, "cramount", "60")
+        ' A line that fails to insert leaves the voucher's lines as they were.
+        Exec("create trigger refused before insert on gltran for each row if new.tranno=2 then signal sqlstate '45000' set message_text='lines are locked'; end if")
+        f.SaveButton.PerformClick()
+        Assert.Equal("100.00", Scalar("select sum(dramount) from gltran where vochno='26010001'"))
+        Exec("drop trigger refused")
         f.SaveButton.PerformClick()
         Assert.Equal("60.00", Scalar("select sum(dramount) from gltran where vochno='26010001'"))
         Assert.Equal("2", Scalar("select count(*) from gltran"))
@@ -230,13 +245,18 @@ Public Class VoucherTests
     End Sub
 
     <Fact>
-    Public Sub DeleteIsRefusedInAPostedPeriodAndWhenDeclined()
+    Public Sub DeleteLeavesTheVoucherWhenDeclinedFailingOrInAPostedPeriod()
         Dim f = OpenOnOneVoucher()
         Replies.Enqueue(DialogResult.No)
         f.cmdDel.PerformClick()
+        Exec("create trigger refused before update on gltran for each row signal sqlstate '45000' set message_text='lines are locked'")
+        Replies.Enqueue(DialogResult.Yes)
+        f.cmdDel.PerformClick()
+        Exec("drop trigger refused")
         Exec("insert into adposting values ('20260105')")
         f.cmdDel.PerformClick()
-        Assert.Equal({"Are You Sure, Delete this document ?", "Cannot delete transactions in Posted Period"}, Said)
+        Assert.Equal({"Are You Sure, Delete this document ?", "Are You Sure, Delete this document ?",
+                      "Cancellation Failed ...... lines are locked", "Cannot delete transactions in Posted Period"}, Said)
         Assert.Equal("0", Scalar("select iscancel from glmast"))
         f.Close()
     End Sub
@@ -278,7 +298,10 @@ Public Class VoucherTests
 
     <Fact>
     Public Sub PreviewShowsTheVouchersReport()
-        Dim f = OpenOnOneVoucher()
+        Session()
+        Voucher("26010001", #1/5/2026#, "1000,100,0", "4000,0,100")
+        Exec("update gltran set remarks='<i>paid</i> & co' where tranno=1")
+        Dim f = Open()
         Dim shown As Form = Nothing
         OnWindow = Sub(w)
                        shown = w
@@ -291,6 +314,8 @@ Public Class VoucherTests
         Assert.Contains("Test Co", report)
         Assert.Contains("JV - 26010001", report)
         Assert.Contains("Cash in Hand", report)
+        Assert.Contains("&lt;i&gt;paid&lt;/i&gt; &amp; co", report)
+        Assert.DoesNotContain("<i>", report)
         Assert.Matches("Total : .*100\.00", report)
         f.Close()
     End Sub

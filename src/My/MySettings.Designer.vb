@@ -20,8 +20,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=.;Initial Catalog=enadb2000;Persist Security Info=True;User ID=sa;Pass"& _ 
-            "word=<password>")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=.;Initial Catalog=enadb2000;Integrated Security=True")>  _
         Public ReadOnly Property MyConnStr() As String
             Get
                 Return CType(Me("MyConnStr"),String)
@@ -32,7 +31,7 @@ Namespace My
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),  _
          Global.System.Configuration.DefaultSettingValueAttribute("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=|DataDirectory|\template\template.md"& _ 
-            "b;Persist Security Info=True;Jet OLEDB:Database Password=<password>")>  _
+            "b")>  _
         Public ReadOnly Property templateConnectionString() As String
             Get
                 Return CType(Me("templateConnectionString"),String)
