@@ -354,9 +354,9 @@ Partial Public Class VoucherUpdateForm
                 DataGridView1.Rows.Add(CType(arrdata, String()))
             End If
         Next
-        Dim numberCol__3 As DataGridViewColumn = _
+        Dim dramountColumn As DataGridViewColumn = _
              DataGridView1.Columns("dramount")
-        With numberCol__3
+        With dramountColumn
             .ValueType = GetType(System.Double)
             .DefaultCellStyle.Alignment = _
                          DataGridViewContentAlignment.MiddleRight
@@ -364,9 +364,9 @@ Partial Public Class VoucherUpdateForm
             .DefaultCellStyle.Format = "N2"
         End With
 
-        Dim numberCol__4 As DataGridViewColumn = _
+        Dim cramountColumn As DataGridViewColumn = _
              DataGridView1.Columns("cramount")
-        With numberCol__4
+        With cramountColumn
             .ValueType = GetType(System.Double)
             .DefaultCellStyle.Alignment = _
                          DataGridViewContentAlignment.MiddleRight

@@ -50,7 +50,7 @@ Partial Public Class VoucherUpdateForm
         End Select
     End Function
 
-    Private Sub POUpdtPUR_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub VoucherUpdateForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim MyFile As String
         Dim objFileVersion As Object
         Dim sFileVersion As String = ""
