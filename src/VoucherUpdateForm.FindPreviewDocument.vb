@@ -155,9 +155,9 @@ Partial Public Class VoucherUpdateForm
                 ' the record.
                 If Len(Trim(lSearch)) Then
                     vochno.Text = lSearch
-                    ' AddMode Empty marks an existing voucher loaded from the find tab.
+                    ' AddMode 0 marks an existing voucher loaded from the find tab.
                     ' cmdCopy_Click checks this mode before turning the voucher into a new one.
-                    AddMode = VariantType.Empty
+                    AddMode = 0
                     ' Selecting TabPage1 raises SelectedIndexChanged, which runs ButtRefr but no
                     ' search, because the search runs only for TabPage2.
                     TabControl1.SelectedTab = TabPage1
@@ -286,20 +286,20 @@ Partial Public Class VoucherUpdateForm
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click
-        ' vbOK is 1, so the name is cleared only when AddMode is 1 or more, as set by
-        ' cmdCopy_Click. A voucher loaded from the find tab has AddMode Empty (0) and keeps its
+        ' The name is cleared only when AddMode is 1 or more, as set by New, Edit and
+        ' cmdCopy_Click. A voucher loaded from the find tab has AddMode 0 and keeps its
         ' document name.
-        If AddMode >= vbOK Then docname.Text = ""
+        If AddMode >= 1 Then docname.Text = ""
     End Sub
 
     Private Sub cmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy.Click
         TabControl1.SelectedTab = TabPage1
         ' Only a loaded existing voucher is turned into a copy. Its grid lines stay, while the
         ' number becomes "**NEW**", the date becomes now and CurRec is reset.
-        If AddMode = VariantType.Empty Then
-            vochno.Text = "**NEW**" : CurRec = VariantType.Empty : vochdate.Value = Now
-            ' vbNull is 1, which marks copy mode for cmdClear_Click.
-            AddMode = vbNull
+        If AddMode = 0 Then
+            vochno.Text = "**NEW**" : CurRec = 0 : vochdate.Value = Now
+            ' AddMode 1 is the add or edit mode that cmdClear_Click checks.
+            AddMode = 1
         End If
         ActiForm()
     End Sub

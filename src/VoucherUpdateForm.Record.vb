@@ -71,7 +71,7 @@ Partial Public Class VoucherUpdateForm
         AlowEdt = Mid(sAccess, 2, 1) = "1"
         AlowDel = Mid(sAccess, 3, 1) = "1"
         AlowPrnt = Mid(sAccess, 4, 1) = "1"
-        ' AddMode and CurRec hold VariantType values, and Nothing compares as 0. AddMode 0 means
+        ' AddMode and CurRec hold numbers, and Nothing sets them to 0. AddMode 0 means
         ' browse and 1 means add or edit. CurRec 1 means a voucher was found and 0 means none.
         ActiInit = Nothing
         CurRec = Nothing

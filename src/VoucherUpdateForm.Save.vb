@@ -10,7 +10,7 @@ Partial Public Class VoucherUpdateForm
 
         ' Each check runs only while misErrors is still 0, so at most one warning is shown per
         ' save.
-        misErrors = VariantType.Empty
+        misErrors = 0
         If (misErrors <= 0) And (IsDBNull(vochdate.Value)) Then
             MsgBox("Date not properly entered!", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
@@ -42,7 +42,7 @@ Partial Public Class VoucherUpdateForm
         If misErrors > 0 Then Exit Sub
 
         txtMessage.Text = ""
-        misErrors = VariantType.Empty
+        misErrors = 0
         mErrMessage = ""
 
         ' A new voucher number is the yyMM prefix of the voucher date followed by a 4-digit
@@ -88,7 +88,7 @@ Partial Public Class VoucherUpdateForm
             mQuery = mQuery + ")"
             mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
             If Len(Trim(mErrMessage)) <= 0 Then
-                CurRec = VariantType.Null
+                CurRec = 1
             Else
                 MsgBox(mQuery & " - " & mErrMessage, MsgBoxStyle.OkOnly)
                 Exit Sub
@@ -288,8 +288,8 @@ Partial Public Class VoucherUpdateForm
 
             mCorrCode = ""
             mCurrDate = vochdate.Value
-            AddMode = VariantType.Empty
-            CurRec = VariantType.Null
+            AddMode = 0
+            CurRec = 1
 
             RefrForm()
             ActiForm()
@@ -300,8 +300,8 @@ Partial Public Class VoucherUpdateForm
     End Sub
 
     Private Sub cmdrev_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRev.Click
-        CurRec = VariantType.Empty
-        AddMode = VariantType.Empty
+        CurRec = 0
+        AddMode = 0
         Call InitReco()
     End Sub
 
@@ -312,7 +312,7 @@ Partial Public Class VoucherUpdateForm
         ' An empty result from HelpShow means nothing was chosen, and the form is left unchanged.
         If Not Len(Trim(sName)) = 0 Then
             vochno.Text = sName
-            AddMode = VariantType.Empty
+            AddMode = 0
             InitReco()
         End If
     End Sub
@@ -342,7 +342,7 @@ Partial Public Class VoucherUpdateForm
 chk1:
         If Not Len(Trim(sName)) = 0 Then
             vochno.Text = sName
-            AddMode = VariantType.Empty
+            AddMode = 0
             InitReco()
         End If
     End Sub
@@ -368,7 +368,7 @@ chk1:
 chk1:
         If Not Len(Trim(sName)) = 0 Then
             vochno.Text = sName
-            AddMode = VariantType.Empty
+            AddMode = 0
             InitReco()
         End If
     End Sub

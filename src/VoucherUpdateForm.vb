@@ -6,12 +6,8 @@ Imports System.Drawing.Printing
 Partial Public Class VoucherUpdateForm
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' In VB.NET every name in this list takes the closing type, so these four are VariantType enum
-    ''' fields rather than untyped variants, and mQuery alone is String.
-    ''' </summary>
-    Dim ActiInit, CurRec, AddMode, misErrors As VariantType, mQuery As String
-    Dim MaxCode, CurrCode As VariantType
+    Dim ActiInit, CurRec, AddMode, misErrors As Integer, mQuery As String
+    Dim MaxCode, CurrCode As Integer
     Dim mtranno As Integer
     Dim dtFindHelpData As DataTable
     Dim mFindQuery, mFindCond, mErrMessage As String
