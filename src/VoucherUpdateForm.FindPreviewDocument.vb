@@ -88,7 +88,6 @@ Partial Public Class VoucherUpdateForm
         ' Orders by date descending, then voucher number descending, then tranno, so one voucher's
         ' lines stay together in entry order.
         mFindQuery = mFindQuery & "order by a.Vochdate desc,a.vochtype,a.vochno desc,a.tranno "
-        dtFindHelpData = New DataTable("FindHelpData")
         dtFindHelpData = getdata(dsnCompType, dsnCompStr, mFindQuery)
         Me.FindGrid.DataSource = dtFindHelpData.DefaultView
         ' These column names must match the query's field names and its aliases Debit and Credit,
@@ -308,7 +307,6 @@ Partial Public Class VoucherUpdateForm
     ''' totals row and two signature lines.
     ''' </summary>
     Private Function ConvertToHtmlFile() As String
-        Dim arHtmlFile As String = ""
         Dim html As New StringBuilder()
         html.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
         html.Append("<head>")
@@ -507,8 +505,7 @@ Partial Public Class VoucherUpdateForm
         html.Append("<br />")
         html.Append("</body>")
         html.Append("</html>")
-        arHtmlFile = html.ToString()
-        Return arHtmlFile
+        Return html.ToString()
     End Function
 
 

@@ -351,7 +351,7 @@ Partial Public Class VoucherUpdateForm
                 arrdata(16) = ""
                 arrdata(17) = IIf(IsDBNull(dst.Rows(ctr).Item("projdesc")) = True, " ", dst.Rows(ctr).Item("projdesc"))
 
-                DataGridView1.Rows.Add(CType(arrdata, String()))
+                DataGridView1.Rows.Add(arrdata)
             End If
         Next
         Dim dramountColumn As DataGridViewColumn = _

@@ -14,7 +14,7 @@ Partial Public Class VoucherUpdateForm
         Dim ctrlName As String
         Select Case KeyCode
             Case Keys.Enter
-                ctrlName = Me.ActiveControl.GetType.Name.Trim.ToString.ToUpper
+                ctrlName = Me.ActiveControl.GetType.Name.Trim.ToUpper
 
                 Select Case ctrlName
                     Case "NumericUpDown".ToUpper
@@ -158,7 +158,6 @@ Partial Public Class VoucherUpdateForm
 
     Private Sub RefrForm()
         Dim GLMastDt As DataTable
-        Dim xDate As String
         ' Fields are reset and reloaded in browse mode or for a new voucher. In edit mode (AddMode
         ' 1, CurRec 1) the values being edited are left alone.
         If AddMode = Nothing Or (AddMode = 1 And CurRec = Nothing) Then
@@ -219,7 +218,6 @@ Partial Public Class VoucherUpdateForm
                     Me.cancuser.Text = IIf(IsDBNull(GLMastDt.Rows(0).Item("cancuser")), "", GLMastDt.Rows(0).Item("cancuser"))
                     Me.cancdttm.Text = IIf(IsDBNull(GLMastDt.Rows(0).Item("cancdttm")), "", GLMastDt.Rows(0).Item("cancdttm"))
 
-                    xDate = Format(GLMastDt.Rows(0).Item("vochdate"), "yyyyMMdd")
                     Me.vochdate.Value = GLMastDt.Rows(0).Item("vochdate")
 
                     If IsDBNull(GLMastDt.Rows(0).Item("docname")) Then

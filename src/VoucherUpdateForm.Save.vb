@@ -29,11 +29,8 @@ Partial Public Class VoucherUpdateForm
 
         If misErrors > 0 Then Exit Sub
 
-        Dim mVocDate As String = (Format(vochdate.Value, "yyyyMMdd"))
-        Dim mPerdStatus As Boolean = ChckPerd(vochdate.Value)
-
         ' The save stops when ChckPerd rejects the voucher date.
-        If Not mPerdStatus Then
+        If Not ChckPerd(vochdate.Value) Then
             MsgBox("Invalid Date", MsgBoxStyle.OkOnly, "WARNING")
             misErrors = misErrors + 1
         End If
@@ -73,11 +70,10 @@ Partial Public Class VoucherUpdateForm
 
         mQuery = "vochtype='" & SqlText(Trim(vochtype.Text)) & "' "
         mQuery = mQuery & "and vochno='" & SqlText(Trim(vochno.Text)) & "' "
-        Dim chk As Boolean = check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery)
         ' If a header already exists for a voucher being edited (CurRec above 0), no insert is
         ' made and the update below overwrites its fields. A new voucher always inserts, so a
         ' number that another user saved first fails on the key instead of being overwritten.
-        If chk = True And CurRec > 0 Then
+        If check_tranexist(dsnCompType, dsnCompStr, "glmast", mQuery) And CurRec > 0 Then
 
         Else
             mQuery = "Insert Into glmast(brancode,vochtype,vochno,"
@@ -99,7 +95,7 @@ Partial Public Class VoucherUpdateForm
         ' correspondence and cancel fields every time.
         If Len(Trim(mErrMessage)) <= 0 Then
             mQuery = "Update glmast Set "
-            mQuery = mQuery + "vochdate='" & Format(vochdate.Value, "yyyy-MM-dd").ToString & "',"
+            mQuery = mQuery + "vochdate='" & Format(vochdate.Value, "yyyy-MM-dd") & "',"
             mQuery &= "corrcode='',"
             mQuery &= "cheqno='',"
             mQuery &= "cheqdate='',"
@@ -115,8 +111,6 @@ Partial Public Class VoucherUpdateForm
                 Exit Sub
             End If
         End If
-
-        Dim varQuote As String = Chr(34)
 
         ' Existing lines are only flagged, not deleted, so that if inserting the new lines fails
         ' they can be restored and the voucher keeps its previous detail.
@@ -182,7 +176,7 @@ Partial Public Class VoucherUpdateForm
                     mQuery2 += "'" & SqlText(vochtype.Text) & "',"
                     mQuery2 += "'" & SqlText(vochno.Text) & "',"
                     mQuery2 += "" & mtranno & ","
-                    mQuery2 += "'" & Format(vochdate.Value, "yyyy-MM-dd").ToString & "',"
+                    mQuery2 += "'" & Format(vochdate.Value, "yyyy-MM-dd") & "',"
                     If IsDBNull(DataGridView1.Rows(i).Cells("acctcode").Value) Then
                         mQuery2 += "'',"
                     Else
@@ -329,9 +323,7 @@ Partial Public Class VoucherUpdateForm
         ' A nonzero sReportLimitDays restricts browsing to vouchers dated within that many days
         ' before now. 0 means no limit.
         If (sReportLimitDays <> 0) Then
-            Dim mdays As Integer = sReportLimitDays
-            Dim mdate As Date = Now.AddDays(-mdays)
-            mQuery = mQuery & "and vochdate>='" & Format(mdate, sDtQuery) & "' "
+            mQuery = mQuery & "and vochdate>='" & Format(Now.AddDays(-sReportLimitDays), sDtQuery) & "' "
         End If
         DT = getdata(dsnCompType, dsnCompStr, mQuery)
         ' max returns a null row when nothing is earlier. sName then stays empty and the current
@@ -355,9 +347,7 @@ chk1:
         mQuery = "select min(vochno) as vochno "
         mQuery = mQuery & "From glmast Where vochtype='" & SqlText(vochtype.Text) & "' and vochno>'" & SqlText(vochno.Text) & "' "
         If (sReportLimitDays <> 0) Then
-            Dim mdays As Integer = sReportLimitDays
-            Dim mdate As Date = Now.AddDays(-mdays)
-            mQuery = mQuery & "and vochdate>='" & Format(mdate, sDtQuery) & "' "
+            mQuery = mQuery & "and vochdate>='" & Format(Now.AddDays(-sReportLimitDays), sDtQuery) & "' "
         End If
         DT = getdata(dsnCompType, dsnCompStr, mQuery)
         ' min returns a null row when nothing is later. sName then stays empty and the current

@@ -1,5 +1,3 @@
-Imports iTextSharp.text.pdf
-Imports iTextSharp.text
 Imports System.Math
 Imports System.Drawing.Printing
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
